@@ -533,7 +533,7 @@ Public Class FormPartitionSetting
 
     '16进制数据输入, 把小写字母a-f、A-F变为大写
     Private Sub TextBoxStartBlock_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBoxStartBlock1.KeyPress, TextBoxStartBlock2.KeyPress, TextBoxStartBlock3.KeyPress, TextBoxStartBlock4.KeyPress, TextBoxStartBlock5.KeyPress, TextBoxStartBlock6.KeyPress, TextBoxStartBlock7.KeyPress, TextBoxStartBlock8.KeyPress, TextBoxStartBlock9.KeyPress, TextBoxStartBlock10.KeyPress, TextBoxStartBlock11.KeyPress, TextBoxStartBlock12.KeyPress, TextBoxStartBlock13.KeyPress, TextBoxStartBlock14.KeyPress, TextBoxStartBlock15.KeyPress, TextBoxStartBlock16.KeyPress
-        e.KeyChar = UP2013Module.ModuleCommon.GetKeyCharHex(e.KeyChar)
+        e.KeyChar = ModuleCommon.GetKeyCharHex(e.KeyChar)
     End Sub
 
 #End Region

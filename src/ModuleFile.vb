@@ -24,8 +24,13 @@ Module ModuleFile
         GaldetraSz
         ProTeltaFen
         GaldetraLanralin
+        PelvaRia
     End Enum
 
+    ''' <summary>
+    ''' The program folder that holds DAT\, INI\ and BUF\.
+    ''' </summary>
+    Friend gcBasePath As String = My.Application.Info.DirectoryPath
     Friend Const gcAppName As String = "FileEmmc848ProPtMtk" '程序名
     Friend Const gcBufferBlankValue As Integer = 0
     Friend Const gcAppVersion As String = "V3.2.05.28"
