@@ -336,8 +336,7 @@ Class ClassFile
                 lenAll(i) = &H200
             End If
             mOpt.ChecksumValue(i) = ""
-            FileName = mOpt.BufferPath & "\Buffer" & i.ToString() & ".buf"
-            ' "Buffer" and "buffer" name the same file on Windows.
+            FileName = mOpt.BufferPath & "\buffer" & i.ToString() & ".buf"
             buffer = New FileStream(FileName, FileMode.OpenOrCreate, FileAccess.Write)
             Try
                 ' Truncating to 0 first makes the new length read as zeros instead of keeping
@@ -1452,7 +1451,7 @@ Class ClassFile
     ''' buffer until runs are listed again.
     ''' </summary>
     Private Sub CreateNewPar(ByVal area As Integer)
-        Dim parFileName As String = mOpt.BufferPath + "\Buffer" & area.ToString() & ".par"
+        Dim parFileName As String = mOpt.BufferPath + "\buffer" & area.ToString() & ".par"
         If File.Exists(parFileName) Then
             File.Delete(parFileName)
         End If
@@ -1514,7 +1513,7 @@ Class ClassFile
             WriteINI("Cheksum", gChksumProsName(0), ret32, mainIniFileName)
             isok(0) = True
         Else
-            retCode(3) = "CHKSUM-USER : NONE"
+            retCode(0) = "CHKSUM-USER : NONE"
         End If
         mOpt.ChecksumValue(0) = retCode(0)
         ReportAlarm(retCode(0))
@@ -1535,7 +1534,7 @@ Class ClassFile
                 WriteINI("Cheksum", gChksumProsName(1), ret32, mainIniFileName)
                 isok(1) = True
             Else
-                retCode(3) = "CHKSUM-BOOT1: NONE"
+                retCode(1) = "CHKSUM-BOOT1: NONE"
             End If
             mOpt.ChecksumValue(1) = retCode(1)
             ReportAlarm(retCode(1))

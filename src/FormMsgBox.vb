@@ -36,13 +36,13 @@ Public Class FormMsgBox
         TopMost = False
         mOk = True
         mInfo = ""
-        ' Hiding keeps the instance alive so the caller can still read Ok.
-        Me.Hide()
+        ' Ending the dialog keeps the instance alive so the caller can still read Ok.
+        Me.DialogResult = DialogResult.OK
     End Sub
     Private Sub ButtonCancel_Click(sender As Object, e As EventArgs) Handles ButtonCancel.Click
         TopMost = False
         mInfo = ""
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
 End Class

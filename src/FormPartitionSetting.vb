@@ -221,9 +221,9 @@ Public Class FormPartitionSetting
                     gPartFile.PartFile = sPartFile
                     mOk = True
                     MsgBox("已经生成配置文件: " & Path.GetFileName(sPartFile) & "，请点击【确定】继续操作...", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "打开分区文件")
-                    ' The form is hidden, not closed, so the caller can still read Ok and the
-                    ' entries stay in place for the next showing.
-                    Me.Hide()
+                    ' Ending the dialog hides it, not disposes it, so the caller can still read
+                    ' Ok and the entries stay in place for the next showing.
+                    Me.DialogResult = DialogResult.OK
                 End If
             Else
             End If
@@ -300,7 +300,7 @@ Public Class FormPartitionSetting
             MsgBox("正在操作中，请稍后...")
             Exit Sub
         End If
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
     ''' <summary>
