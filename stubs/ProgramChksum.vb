@@ -10,10 +10,10 @@ Namespace FileChksumPros
         ''' <summary>Adds every byte of the named files (empty names skipped) into sum, modulo 2^32.</summary>
         Public Function CalcFilesChksum(ByVal files() As String, ByVal checksum() As Byte, ByRef sum As UInteger) As ModuleDLL.EnumRetcode
             Dim total As Long = 0
+            Dim buf(1048575) As Byte
             For Each fn As String In files
                 If fn = "" Then Continue For
                 If Not File.Exists(fn) Then Return ModuleDLL.EnumRetcode.RC_FAIL
-                Dim buf(1048575) As Byte
                 Using fs As New FileStream(fn, FileMode.Open, FileAccess.Read)
                     Dim n As Integer = fs.Read(buf, 0, buf.Length)
                     Do While n > 0

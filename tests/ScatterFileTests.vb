@@ -13,10 +13,11 @@ Public Class ScatterFileTests
     Private Shared Sub FillRows(p As FormPartitionSetting, ParamArray rows()() As Object)
         For i = 0 To rows.Length - 1
             Dim n As String = (i + 1).ToString()
-            DirectCast(p.Panel2.Controls.Find("TextBoxPM" & n, True).Concat(p.Panel3.Controls.Find("TextBoxPM" & n, True)).First(), TextBox).Text = CStr(rows(i)(0))
-            DirectCast(p.Panel2.Controls.Find("TextBoxStartBlock" & n, True).Concat(p.Panel3.Controls.Find("TextBoxStartBlock" & n, True)).First(), TextBox).Text = CStr(rows(i)(1))
-            DirectCast(p.Panel2.Controls.Find("ComboBox" & n, True).Concat(p.Panel3.Controls.Find("ComboBox" & n, True)).First(), ComboBox).SelectedIndex = CInt(rows(i)(2))
-            DirectCast(p.Panel2.Controls.Find("CheckBox" & n, True).Concat(p.Panel3.Controls.Find("CheckBox" & n, True)).First(), CheckBox).Checked = True
+            Dim row As Func(Of String, Control) = Function(name) p.Controls.Find(name & n, True).Single()
+            row("TextBoxPM").Text = CStr(rows(i)(0))
+            row("TextBoxStartBlock").Text = CStr(rows(i)(1))
+            DirectCast(row("ComboBox"), ComboBox).SelectedIndex = CInt(rows(i)(2))
+            DirectCast(row("CheckBox"), CheckBox).Checked = True
         Next
     End Sub
 
