@@ -540,9 +540,9 @@ Class ClassFile
         note &= Lang("文件目录: ", "Directory: ") & dirName & vbCrLf
         ReportAlarm(Lang("文件目录: ", "Directory: ") & dirName)
 
+        Dim fr As FileStream = Nothing, fw As FileStream = Nothing
         Try
             Dim bufFile As String = ""
-            Dim fr, fw As FileStream
             Dim blockSize As Integer = mMaxBlockSize
             Dim addr, fileBufLen As Long
             Dim readBuffer As Byte() = New Byte(blockSize - 1) {}
@@ -603,6 +603,7 @@ Class ClassFile
                             End If
                         Next
                     Else
+                        readBuffer = New Byte(blockSize - 1) {}
                         For addr = 0 To fileBufLen - 1 Step blockSize
                             If addr + blockSize >= fileBufLen Then
                                 blockSize = fileBufLen - addr
@@ -673,6 +674,8 @@ Class ClassFile
             ReportSuccess(Lang("保存文件成功", "Saved"), Lang("保存缓冲区到文件成功", "Save buffer success."))
             Return True
         Catch ex As Exception
+            If fr IsNot Nothing Then fr.Close()
+            If fw IsNot Nothing Then fw.Close()
             ReportAlarm("Systerm error: " & ex.ToString())
             ReportError(Lang("保存文件错误", "Save file error"), Lang("保存缓冲区数据到文件时发生错误！", "Save file error."))
             Return False
@@ -1105,7 +1108,7 @@ Class ClassFile
             End If
         Next
 
-        ReportAlarm(Lang("从目录导入: ", "Load from: ") & Path.GetDirectoryName(fileName))
+        ReportAlarm(Lang("从目录导入: ", "Load from: ") & If(fileName = "", "", Path.GetDirectoryName(fileName)))
         Dim BcsChange As Boolean = False
         mOpt.ProjectName = ""
         mOpt.ImageName = ""
@@ -1119,6 +1122,7 @@ Class ClassFile
 
         Dim fileLen, sumValue, areaSum, sumAreaNew As Long
         Dim sumAll As Long = 0
+        Dim fr As FileStream = Nothing, fw As FileStream = Nothing
         Try
             Dim blockSize As Integer
             Dim maxBlockLen As Integer
@@ -1128,8 +1132,6 @@ Class ClassFile
             Dim addr, addrTotal As Long
 
             Dim blockAddr, blockAddrEnd, blockLen As Long
-            Dim fr As FileStream
-            Dim fw As FileStream
             Const area As Integer = 1
             Const cubeLen As Integer = 512
             Dim blockType As Integer
@@ -1376,6 +1378,8 @@ Class ClassFile
             End If
             Return True
         Catch ex As Exception
+            If fr IsNot Nothing Then fr.Close()
+            If fw IsNot Nothing Then fw.Close()
             ReportAlarm("Systerm error: " & ex.ToString())
             ReportError(Lang("打开文件错误", "Open file error"), Lang("打开文件到缓冲区时发生错误！", "Open file error."))
             Return False
@@ -1400,18 +1404,22 @@ Class ClassFile
             ret = clsImg.DecodePartVer(ver, partversion, ini)
         End If
         If Not ret Or ver < 0 Or ver > 3 Then
+            fs.Close()
             Return False
         End If
 
         ret = clsImg.DecodePartInit()
         If Not ret Then
+            fs.Close()
             Return False
         End If
         If clsImg.IniError Then
+            fs.Close()
             Return False
         End If
         clsImg.ImgAddress = 0
         If Not clsImg.GetImageInfo() Then
+            fs.Close()
             Return False
         End If
 
@@ -1736,9 +1744,6 @@ Class ClassFile
             Dim fr As New FileStream(mOpt.FileName(0), FileMode.Open, FileAccess.Read, FileShare.Read, &H100000)
             Dim fw As New FileStream(mOpt.BufferPath & "\buffer0.buf", FileMode.OpenOrCreate, FileAccess.Write, FileShare.Write, &H100000)
 
-            ' This is the length of buffer0 before truncation, and progress is measured
-            ' against this old length.
-            Dim fBufLen As Long = fw.Length
             Dim fileLen As Long = fr.Length
             Dim h, j As Long
             Dim i, n, blockLen As Integer
@@ -1777,7 +1782,7 @@ Class ClassFile
                     fr.Read(blockParts, 0, n)
                     fw.Seek(h, SeekOrigin.Begin)
                     fw.Write(blockParts, 0, n)
-                    progValue = CInt((h / fBufLen) * 100)
+                    progValue = CInt((h / fw.Length) * 100)
                     If progValue <> progValue0 Then
                         progValue0 = progValue
                         mRep.Prog = progValue
@@ -1828,7 +1833,6 @@ Class ClassFile
             Dim progValue, progValue0 As Integer
             Dim fr As New FileStream(mOpt.FileName(0), FileMode.Open, FileAccess.Read, FileShare.Read, &H100000)
             Dim fw As New FileStream(mOpt.BufferPath & "\buffer" & (area + 1).ToString() & ".buf", FileMode.OpenOrCreate, FileAccess.Write, FileShare.Write, &H100000)
-            Dim fBufLen As Long = fw.Length
             Dim fileLen As Long = fr.Length
             Dim h, j As Long
             Dim i, n, blockLen As Integer
@@ -1841,6 +1845,9 @@ Class ClassFile
             fw.SetLength(bufLen0)
             For i = 0 To nBlok - 1
                 If mCancel Then
+                    fw.Flush()
+                    fw.Close()
+                    fr.Close()
                     ReportCancel()
                     Return False
                 End If
@@ -1856,7 +1863,7 @@ Class ClassFile
                     fr.Read(blockParts, 0, n)
                     fw.Seek(h, SeekOrigin.Begin)
                     fw.Write(blockParts, 0, n)
-                    progValue = CInt((h / fBufLen) * 100)
+                    progValue = CInt((h / fw.Length) * 100)
                     If progValue <> progValue0 Then
                         progValue0 = progValue
                         mRep.Prog = progValue
@@ -2241,8 +2248,8 @@ Class ClassFile
         Dim lenAreaNew(3) As Long
         Dim sumValue(15) As Long
         Dim mes As String = ""
-        Dim fw As FileStream
-        Dim fr As FileStream = New FileStream(gPartFile.FileName(0), FileMode.Open, FileAccess.Read, FileShare.Read, &H100000)
+        Dim fw As FileStream = Nothing
+        Dim fr As FileStream = Nothing
         Try
             mOpt.ProjectName = ""
             mOpt.ImageName = ""
@@ -2303,6 +2310,7 @@ Class ClassFile
                         ReportCaution(mes)
                         ' A missing part file aborts here, leaving the buffers reset and the
                         ' areas deselected.
+                        If fCnt(k) > 0 Then fw.Close()
                         Return False
                     End If
 
@@ -2319,6 +2327,8 @@ Class ClassFile
                         Else
 
                             ReportCaution("    " & mAreaName(k) & " 用户选择打开文件 " & partFile & ", 指定地址超过当前选型的器件容量！请重新操作以匹配器件容量...")
+                            fr.Close()
+                            If fCnt(k) > 0 Then fw.Close()
                             Return False
                         End If
                     End If

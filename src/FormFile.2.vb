@@ -474,6 +474,7 @@ Partial Public Class FormFile
         Else
 
             Msg("未选择文件！")
+            Return False
         End If
 
         ' Saving needs at least one file name. If all four are empty, the method returns False.

@@ -450,7 +450,7 @@ Partial Public Class FormFile
 
             Dim bufferSize As Long, diskSize As Long
             If Not clsFile.CheckDiskFreeSpace(sFileName, bufferSize, mOpt.BufferPath, diskSize) Then
-                MsgBox("数据文件容量(" & Hex(bufferSize) & "h) > 缓冲区所在磁盘分区[" & IO.Path.GetPathRoot(sFileName) & "]容量(" & Hex(diskSize) & "h)! " & vbCrLf &
+                MsgBox("数据文件容量(" & Hex(bufferSize) & "h) > 缓冲区所在磁盘分区[" & IO.Path.GetPathRoot(mOpt.BufferPath) & "]容量(" & Hex(diskSize) & "h)! " & vbCrLf &
                         "不能打开数据文件到缓冲区。可以不选择【导入到缓冲区】...", MsgBoxStyle.Exclamation, Lang("打开文件....", "Open File...."))
                 txtOpenPartTable.Text = ""
                 mOper = ""
@@ -459,8 +459,9 @@ Partial Public Class FormFile
             End If
 
             Dim FileLen As Long = My.Computer.FileSystem.GetFileInfo(sFileName).Length
-            ' Partition table files over 2048 bytes are rejected and the field is cleared.
-            If FileLen > 2048 Then
+            ' Partition table files larger than one device block are rejected and the field is
+            ' cleared.
+            If FileLen > mDev.SizeNandBlock(0) Then
                 Msg("选择的文件容量(" & Hex(FileLen) & "h) 大于" & mDev.SizeNandBlock(0) & "-Bytes! " & vbCrLf &
                     "请确认是否打开正确有效的分区表文件？")
                 txtOpenPartTable.Text = ""

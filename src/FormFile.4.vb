@@ -50,7 +50,7 @@ Partial Class FormFile
 
         Dim scattercont() As String = File.ReadAllLines(fn)
         '第一行内容
-        If InStr(scattercont(0), "<Partitions flash_size=") = 0 Then
+        If scattercont.Length = 0 OrElse InStr(scattercont(0), "<Partitions flash_size=") = 0 Then
             sCaption = "检测到非有效格式的分区表配置文件！"
             MsgBox(sCaption, MsgBoxStyle.Exclamation, "警告！！！")
             Pro("   " & sCaption, Color.Red)
@@ -509,14 +509,15 @@ Partial Class FormFile
 
     Private Function ReadSha256File(ByVal fn As String, ByRef sum As String) As Boolean
         Dim i, j As Integer
-        Dim mSHA256SumFileStream As StreamReader
+        Dim mSHA256SumFileStream As StreamReader = Nothing
         '
         sum = ""
         Try
             If File.Exists(fn) Then
                 mSHA256SumFileStream = New StreamReader(fn)
                 ' Only the first line is read. An empty file makes ReadLine return Nothing, so
-                ' Trim throws. The catch below then shows the message and returns False.
+                ' Trim throws. The catch below then closes the file, shows the message and returns
+                ' False.
                 sum = mSHA256SumFileStream.ReadLine.Trim
                 mSHA256SumFileStream.Close()
                 '
@@ -534,6 +535,7 @@ Partial Class FormFile
                 Return False
             End If
         Catch ex As Exception
+            If mSHA256SumFileStream IsNot Nothing Then mSHA256SumFileStream.Close()
             MsgBox(ex.ToString)
             Return False
         End Try

@@ -146,7 +146,6 @@ Partial Public Class FormFile
     End Sub
     Private Sub Report()
         Dim rep As String
-        mRep.Color = gColor.colorNormal
         ' The host splits this on "//". The leading "0" and the order of the ten fields after it
         ' must match the host's parser.
         rep = "0" & "//" & mRep.Oper.ToString & "//" & _

@@ -1,8 +1,7 @@
 Partial Public Class FormFile
 
     ''' <summary>
-    ''' Returns True only when GetImageInfo recognizes fn. FileName(0) is set to fn before the
-    ''' check, even when the check fails.
+    ''' Returns True only when GetImageInfo recognizes fn.
     ''' </summary>
     Private Function ScanImage(ByVal fn As String) As Boolean
 
@@ -19,7 +18,6 @@ Partial Public Class FormFile
 
             Me.txtNoteOpenFile.Text = ""
 
-            mOpt.FileName(0) = fn
             If Not clsFile.GetImageInfo(fn, pt, ua, ps, ms, ds, sl, ff, mOpt.SelectAreaSize, mOpt.SelectArea, pw) Then
                 Return False
             End If
@@ -149,7 +147,7 @@ Partial Public Class FormFile
             Dim bl As Long
             If Not clsFile.CheckDiskFreeSpace(fn, fl, mOpt.BufferPath, bl) Then
                 Msg("数据文件容量(" & Hex(fl) & "h) > 缓冲区所在磁盘分区[" & _
-                    System.IO.Path.GetPathRoot(fn) & "]容量(" & Hex(bl) & "h)! " & vbCrLf & _
+                    System.IO.Path.GetPathRoot(mOpt.BufferPath) & "]容量(" & Hex(bl) & "h)! " & vbCrLf & _
                     "不能打开数据文件到缓冲区, 可以不选择【导入到缓冲区】...")
                 ' On failure mOper is not set, so the previous operation stays in effect. Sizes
                 ' here are shown in hex.

@@ -59,23 +59,24 @@ Module ModuleMain
     Friend gBootFileSize(2) As Long
 
     ''' <summary>
-    ''' Each node named Section appends Name.Length values to Value, so element k's attribute i sits
-    ''' at k*n+i. For example, with n = 3, two matches give six entries. An empty or "null" name
-    ''' yields "". Any exception, such as a missing file or malformed XML, returns False, and Value
+    ''' Each element named Section appends Name.Length values to Value, so element k's attribute i
+    ''' sits at k*n+i. For example, with n = 3, two matches give six entries. An empty or "null"
+    ''' name, or an attribute the element lacks, yields "". Any exception, such as a missing file or malformed XML, returns False, and Value
     ''' keeps what was filled so far.
     ''' </summary>
     Friend Function ReadConfigXml(ByVal FileName As String, ByVal Section As String, ByVal Name() As String, ByRef Value() As String, ByRef sectionsum As Integer) As Boolean
+        Dim _xmlr As Xml.XmlTextReader = Nothing
         Try
             Dim i As Integer
             Dim n As Integer    '节点数
             Dim j As Integer    '已加的节点数
             n = Name.Length
             j = 0
-            Dim _xmlr As Xml.XmlTextReader = New Xml.XmlTextReader(FileName)
+            _xmlr = New Xml.XmlTextReader(FileName)
             _xmlr.WhitespaceHandling = Xml.WhitespaceHandling.None
             sectionsum = 0
             Do While _xmlr.Read
-                If (_xmlr.Name = Section) Then
+                If _xmlr.NodeType = Xml.XmlNodeType.Element AndAlso _xmlr.Name = Section Then
                     sectionsum = sectionsum + 1
                     ' Preserve keeps the values from earlier matches while room is added for this
                     ' one.
@@ -84,8 +85,7 @@ Module ModuleMain
                         If (Name(i) = "") Or (Name(i) = "null") Then
                             Value(i + j) = ""
                         Else
-                            _xmlr.MoveToAttribute(Name(i))
-                            Value(i + j) = _xmlr.Value
+                            Value(i + j) = If(_xmlr.MoveToAttribute(Name(i)), _xmlr.Value, "")
                         End If
                     Next i
                     j = j + n
@@ -95,6 +95,7 @@ Module ModuleMain
             _xmlr.Close()
             Return True
         Catch ex As Exception
+            If _xmlr IsNot Nothing Then _xmlr.Close()
             Return False
         End Try
     End Function

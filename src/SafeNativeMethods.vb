@@ -31,7 +31,7 @@ Friend NotInheritable Class SafeNativeMethods
     ''' can be lower than total free bytes when disk quotas apply.
     ''' </summary>
     <DllImport("kernel32", EntryPoint:="GetDiskFreeSpaceExA", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Friend Shared Function GetDiskFreeSpaceEx(<MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpDirectoryName As String, ByRef lpFreeBytesAvailableToCaller As Long, ByRef lpTotalNumberOfBytes As Long, ByRef lpTotalNumberOfFreeBytes As Long) As Long
+    Friend Shared Function GetDiskFreeSpaceEx(<MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpDirectoryName As String, ByRef lpFreeBytesAvailableToCaller As Long, ByRef lpTotalNumberOfBytes As Long, ByRef lpTotalNumberOfFreeBytes As Long) As Integer
     End Function
 
 End Class

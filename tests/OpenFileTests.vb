@@ -52,6 +52,12 @@ Public Class OpenFileTests
             Assert.Equal({"EMMC,EM008M BGA153,OpenFile,0," & Hex(sum), "0,0,0,60000," & Hex(sum)}, File.ReadAllLines(Path.Combine(h.BufPath, "buffer0.par")))
             Assert.Contains("File MD5: " & Md5Of(fn), h.Infos())
             Assert.Contains("USER    : " & Hex(sum).PadLeft(8, "0"c), h.Infos())
+
+            ' A name that is not on disk (typed over the browsed one) clears the buffer.
+            Dim o = h.Opt("OpenFile")
+            o.FileName(0) = Path.Combine(h.BasePath, "typo.bin")
+            Assert.True(h.NewFile(o).OpenFile())
+            Assert.True(h.Buf(0).All(Function(b) b = 0))
         End Using
     End Sub
 
@@ -136,9 +142,13 @@ Public Class OpenFileTests
             Dim plainFile As String = Path.Combine(h.BasePath, "plain.img")
             File.WriteAllBytes(plainFile, New Byte(1023) {})
             Dim f As FormFile = h.ShowForm("OpenFile")
+            Dim fn As String = MakeDataFiles(h)
+            PickUserFile(f, fn)
 
             Assert.True(CBool(TestHost.CallPrivate(f, "ScanImage", imageFile)))
             Assert.False(CBool(TestHost.CallPrivate(f, "ScanImage", plainFile)))
+            ' Scanning a file picked for another area leaves the USER file as it was.
+            Assert.Equal(fn, f.Opt.FileName(0))
         End Using
     End Sub
 
@@ -162,8 +172,6 @@ Public Class OpenFileTests
             Dim data() As Byte = Enumerable.Range(0, 9728).Select(Function(i) CByte(i Mod 253)).ToArray()
             Dim fn As String = Path.Combine(h.BasePath, "all.bin")
             File.WriteAllBytes(fn, data)
-            ' The programmer creates its buffers when it starts; progress is measured against them.
-            h.NewFile(h.Opt("OpenFile")).CreateBuffer()
             Dim f As FormFile = h.ShowForm("OpenFile")
             PickUserFile(f, fn)
             ' What ButtonOpenPartTable_Click sets for the table picked in its dialog.
@@ -179,6 +187,17 @@ Public Class OpenFileTests
             Assert.Equal(data.Skip(9216).Take(512), h.Buf(3).Skip(2048).Take(512))
             Assert.Equal(&H400000, h.Buf(3).Length)
             Assert.Equal(File.ReadAllBytes(tableFile), File.ReadAllBytes(Path.Combine(h.BufPath, "BufferPart.buf")))
+
+            ' Cancelled while BOOT1 loads: the data file and the buffer are let go.
+            Dim o = h.Opt("OpenFile")
+            o.FileName(0) = fn
+            Dim c As GALVALIA.ClassFile = h.NewFile(o)
+            c.OpenPartFileName = tableFile
+            c.OpenFileDataType = gFileDataType.PartStack
+            AddHandler c.ReportFile, Sub(r) If r.Contains("正在装载数据到缓冲区 BOOT1") Then c.Cancel = True
+            Assert.False(c.OpenFile())
+            File.Open(fn, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
+            File.Open(Path.Combine(h.BufPath, "buffer2.buf"), FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
         End Using
     End Sub
 

@@ -46,18 +46,26 @@ Public Class SaveFileTests
     End Sub
 
     <Fact>
-    Public Sub LeavingAnAreaOutAsksFirstAndCancelSavesNothing()
+    Public Sub NoAreaIsRefusedAndLeavingAnAreaOutAsksFirstAndCancelSavesNothing()
         Using h As New TestHost
             FillBuffers(h)
             Dim f As FormFile = h.ShowForm("SaveFile")
             Dim target As String = Path.Combine(h.BasePath, "img.user")
             TestHost.CallPrivate(f, "SelectAllAreaForSave", target)
             TestHost.SetField(f, "mOper", "SaveFile")
-            f.CheckBoxSaveBoot2.Checked = False
+            For Each box In {f.CheckBoxSaveUser, f.CheckBoxSaveExtcsd, f.CheckBoxSaveBoot1, f.CheckBoxSaveBoot2}
+                box.Checked = False
+            Next
+            f.ButtonOk.PerformClick()
+            Assert.Equal("未选择文件！", h.Boxes.Single())
+            Assert.False(f.Ok)
 
+            f.CheckBoxSaveUser.Checked = True
+            f.CheckBoxSaveExtcsd.Checked = True
+            f.CheckBoxSaveBoot1.Checked = True
             h.Answer = False
             f.ButtonOk.PerformClick()
-            Assert.Contains("未选择保存：BOOT2！", h.Boxes.Single())
+            Assert.Contains("未选择保存：BOOT2！", h.Boxes.Last())
             Assert.False(f.Ok)
             Assert.Empty(Directory.GetFiles(h.BasePath))
 

@@ -1,4 +1,5 @@
 Imports GALVALIA.ModuleMain
+Imports UP2013Module.ModuleDLL
 
 ''' <summary>Job 5: the Open Scattered File tab and the Partition Setting dialog.</summary>
 Public Class ScatterFileTests
@@ -99,7 +100,7 @@ Public Class ScatterFileTests
     End Sub
 
     <Fact>
-    Public Sub ATableWithoutFlashSizeIsRefused()
+    Public Sub ATableWithoutFlashSizeIsRefusedAndEachPartIsReadOnceWithItsOwnAttributes()
         Using h As New TestHost
             Dim bad As String = Path.Combine(h.BasePath, "bad.xml")
             File.WriteAllLines(bad, {"<Partitions>", "</Partitions>"})
@@ -108,6 +109,16 @@ Public Class ScatterFileTests
             Assert.False(CBool(TestHost.CallPrivate(f, "OpenPartXmlFile", bad)))
             Assert.Equal("", f.txtOpnePartXmlFile.Text)
             Assert.Contains("检测到非有效格式的分区表配置文件！", h.Infos())
+            Assert.Equal(CInt(gColor.colorError).ToString(), h.ColorOf("检测到非有效格式的分区表配置文件！"))
+
+            ' A part with its own closing tag and no region.
+            Dim good As String = Path.Combine(h.BasePath, "good.xml")
+            File.WriteAllLines(good, {"<Partitions flash_size=""0x40000000"" block_size=""0x200"">",
+                                      "<Partition id=""Dat01"" size=""0x200"" file_name=""a.bin"" start_addr=""0x80000"" operation_type=""download""></Partition>",
+                                      "</Partitions>"})
+            Assert.True(CBool(TestHost.CallPrivate(f, "OpenPartXmlFile", good)))
+            Assert.Equal(1, gConfigMain.SectionSum)
+            Assert.Contains(",,a.bin,", f.txtInfo.Text)
         End Using
     End Sub
 

@@ -102,6 +102,13 @@ Friend NotInheritable Class TestHost
         End SyncLock
     End Function
 
+    ''' <summary>The Color field of the first report whose Info holds the text.</summary>
+    Friend Function ColorOf(info As String) As String
+        SyncLock mReports
+            Return mReports.Select(Function(r) Split(r, "//")).First(Function(p) p.Length > 6 AndAlso p(4).Contains(info))(6)
+        End SyncLock
+    End Function
+
     ''' <summary>How many times FormFile's worker has finished (its last report, progress 100).</summary>
     Friend Function Done() As Integer
         SyncLock mReports
