@@ -326,7 +326,6 @@ Class ClassFile
         ' differs.
         mOpt.ChecksumValue = New String(3) {}
         Dim buffer As FileStream
-        Dim AreaLen As Long
         Dim FileName As String = ""
         Dim lenAll(mAreaName.Length - 1) As Long
         For i = 0 To 3
@@ -736,7 +735,6 @@ Class ClassFile
         sizeall = clsImg.SizeAll
         blocksize = clsImg.BlockSize
         Note = clsImg.Note
-        Dim CheckSumName As String = ""
         ' Five slots are made but only 0 to 3 are filled. A record that fails to decode leaves
         ' its size at 0, and all four areas are marked True whatever the sizes.
         ReDim sizeArea(4)
@@ -839,15 +837,11 @@ Class ClassFile
         Dim starttime As Integer = My.Computer.Clock.TickCount
         Dim progValue, progValue0 As Integer
 
-        Dim brkAddrPot As Long = 0     '分界点
         Dim i, AreaSizeAll As Integer
-        Dim blockAddr, blockAddrEnd, blockLen As Long
+        Dim blockAddr, blockAddrEnd As Long
         Dim blockchkSum As Long
         Dim areaSum As Long
-        Dim addr, BcsNum As Long
-        Dim escFlag, SkipCheckLen As Long
-        Dim cs(0) As String
-        Dim csi As Integer = 0
+        Dim addr As Long
         Dim sumAll As Long = 0
 
         For i = 0 To 3
@@ -876,7 +870,6 @@ Class ClassFile
             For i = 0 To AreaSizeAll
                 cs0Num = 0
                 ReDim cs0(0)
-                BcsNum = 0
                 areaSum = 0
                 blockAddr = 0
 
@@ -917,7 +910,6 @@ Class ClassFile
                         blockchkSum += buf(bytei)
                     Next
                     areaSum += blockchkSum
-                    BcsNum += blockSize
                     If i = 0 Then
                         ' For area 0 the running byte count equals addr because blocks are
                         ' contiguous, so both branches write the same value.
@@ -1739,14 +1731,13 @@ Class ClassFile
             Dim blockParts() As Byte = New Byte(sizeBlock - 1) {}
             Dim sector0() As Byte = New Byte(511) {}
             Array.Clear(sector0, 0, &H200)
-            Dim empty16() As Byte = New Byte(63) {}
             Dim progValue, progValue0 As Integer
             Dim fr As New FileStream(mOpt.FileName(0), FileMode.Open, FileAccess.Read, FileShare.Read, &H100000)
             Dim fw As New FileStream(mOpt.BufferPath & "\buffer0.buf", FileMode.OpenOrCreate, FileAccess.Write, FileShare.Write, &H100000)
 
             Dim fileLen As Long = fr.Length
-            Dim h, j As Long
-            Dim i, n, blockLen As Integer
+            Dim h As Long
+            Dim i, n As Integer
             ReportAlarm(Lang("数据文件: ", "Data file: ") & mOpt.FileName(0))
             nBlok = mBlocks_Checked.Length \ 6
             Dim oneEnd As Boolean = False
@@ -1767,10 +1758,8 @@ Class ClassFile
                     Return False
                 End If
                 If mBlocks_Checked(i * 6) = 0 Then
-                    n = CInt(mBlocks_Checked(i * 6 + 4) \ 8)
                     sizeBlock = CInt(mBlocks_Checked(i * 6 + 2))
                     h = mBlocks_Checked(i * 6 + 1)
-                    j = h + sizeBlock
                     n = CInt(mBlocks_Checked(i * 6 + 5) * cubeLen)
                     ' For entries built by CalcUserData_Partition_NF, sector count x 512
                     ' equals the stored length, so the array sized for one device block is
@@ -1834,8 +1823,8 @@ Class ClassFile
             Dim fr As New FileStream(mOpt.FileName(0), FileMode.Open, FileAccess.Read, FileShare.Read, &H100000)
             Dim fw As New FileStream(mOpt.BufferPath & "\buffer" & (area + 1).ToString() & ".buf", FileMode.OpenOrCreate, FileAccess.Write, FileShare.Write, &H100000)
             Dim fileLen As Long = fr.Length
-            Dim h, j As Long
-            Dim i, n, blockLen As Integer
+            Dim h As Long
+            Dim i, n As Integer
 
             nBlok = mBlocks_Checked.Length \ 6
             Dim oneEnd As Boolean = False
@@ -1854,7 +1843,6 @@ Class ClassFile
                 If mBlocks_Checked(i * 6) = area Then
                     sizeBlock = CInt(mBlocks_Checked(i * 6 + 2))
                     h = mBlocks_Checked(i * 6 + 1)
-                    j = h + sizeBlock
                     n = CInt(mBlocks_Checked(i * 6 + 5) * cubeLen)
                     If n <> sizeBlock Then
                         blockParts = New Byte(sizeBlock) {}
@@ -2093,7 +2081,6 @@ Class ClassFile
     ''' </summary>
     Private Function CalcUserData_Partition_NF(ByRef block_checked As Long()) As Boolean
         Try
-            Dim nArea As Integer = 0
             Dim bw As Integer = CInt(mDev.BwNand(0))
             Dim sizePage As Int32 = mDev.SizeNandPage(0)
             Dim sizeBlock As Integer = CInt(mDev.SizeNandBlock(0))
@@ -2112,7 +2099,6 @@ Class ClassFile
             Dim nC As Integer
             Dim j As Long
             Dim k As Long
-            Dim ms As String = ""
 
 
             ' This is the number of sectors per device block. A SizeNandBlock below 512 makes
@@ -2177,20 +2163,6 @@ Class ClassFile
                 block_checked(i * 6 + 5) = CLng(arrAdre(i))
             Next
 
-            ms = ""
-            For i = 0 To UBound(mPAR, 2)
-                ms += vbCrLf & "  P" & i & ": " & Hex(mPAR(0, i)) & " - " & Hex(mPAR(1, i)) & " = " & Hex(mPAR(3, i)) & _
-                " , D= " & Hex(mPAR(2, i))
-                ms += "     Dec: " & mPAR(0, i) & " - " & mPAR(1, i) & " = " & mPAR(3, i) & _
-                " , D= " & mPAR(2, i)
-            Next
-
-            ms = ""
-            For i = 0 To n
-                ms += vbCrLf & "  area " & arrArea(i).ToString() & ",  B " & i & ": " & Hex(arrAdrs(i)) & " - " & arrAdre(i) & " = " & Hex(arrLens(i))
-                If CInt(arrAdre(i)) <> nBlockArea Then ms += "             - mul = " & arrAdre(i)
-            Next
-
             Return True
         Catch ex As Exception
             ReportAlarm("Systerm error: " & ex.ToString())
@@ -2237,11 +2209,10 @@ Class ClassFile
         Dim buf As Byte() = New Byte(511) {}
         Dim addr, fileLen, flen As Long
         Dim partLen, endAddr As Long
-        Dim Area As Single
         Dim rdReadLen As Integer
         Dim addrend As Long
-        Dim j, k, n As Integer
-        Dim cnt(3), fCnt(3) As Integer
+        Dim j, k As Integer
+        Dim fCnt(3) As Integer
         Dim fileName(3) As String
         Dim progText As String
         Dim sumAll As Long
@@ -2288,7 +2259,6 @@ Class ClassFile
                 progText = ""
                 For j = 0 To 15
                     sumValue(j) = 0
-                    Area = My.Computer.Clock.TickCount
                     If Not gPartFile.Check(j) Then Continue For
                     If k = 0 Then '用户区
                         If gPartFile.Area(j) <> 0 Then Continue For

@@ -443,7 +443,6 @@ Partial Public Class FormFile
     ''' </summary>
     Public Function SaveFile() As Boolean
 
-        Dim selok As Boolean
         Dim lis As String
         Dim myThread As System.Threading.Thread = Nothing
 

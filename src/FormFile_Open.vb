@@ -45,7 +45,6 @@ Partial Public Class FormFile
 
         Dim af As String
         Dim bn As String
-        Dim en As String
         Dim fx As String
 
         af = System.IO.Path.GetDirectoryName(fn)
@@ -53,7 +52,6 @@ Partial Public Class FormFile
         If Strings.Right(af, 1) <> "\" Then af = af & "\"
 
         bn = System.IO.Path.GetFileNameWithoutExtension(fn)
-        en = System.IO.Path.GetExtension(fn)
 
         fx = ""
         For i = 0 To 3

@@ -309,7 +309,6 @@ Public Class FormPartitionSetting
     ''' </summary>
     Private Sub ButtonBrowsePartFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click, Button15.Click, Button14.Click, Button13.Click, Button12.Click, Button11.Click, Button10.Click, Button9.Click, Button8.Click, Button7.Click, Button6.Click, Button5.Click, Button4.Click, Button3.Click, Button2.Click, Button16.Click
         Dim chk As CheckBox
-        Dim btn As Button
         Dim txt As TextBox
         If mBusy Then
             Exit Sub
@@ -324,7 +323,6 @@ Public Class FormPartitionSetting
             fl = My.Computer.FileSystem.GetFileInfo(fn).Length
             If sender.Equals(Button1) Then
                 chk = CheckBox1
-                btn = Button1
                 txt = TextBoxPM1
                 chk.Checked = True
                 gPartFile.Check(0) = True
@@ -337,7 +335,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock1.Focus()
             ElseIf sender.Equals(Button2) Then
                 chk = CheckBox2
-                btn = Button2
                 txt = TextBoxPM2
                 chk.Checked = True
                 gPartFile.Check(1) = True
@@ -347,7 +344,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock2.Focus()
             ElseIf sender.Equals(Button3) Then
                 chk = CheckBox3
-                btn = Button3
                 txt = TextBoxPM3
                 chk.Checked = True
                 gPartFile.Check(2) = True
@@ -357,7 +353,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock3.Focus()
             ElseIf sender.Equals(Button4) Then
                 chk = CheckBox4
-                btn = Button4
                 txt = TextBoxPM4
                 chk.Checked = True
                 gPartFile.Check(3) = True
@@ -367,7 +362,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock4.Focus()
             ElseIf sender.Equals(Button5) Then
                 chk = CheckBox5
-                btn = Button5
                 txt = TextBoxPM5
                 chk.Checked = True
                 gPartFile.Check(4) = True
@@ -377,7 +371,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock5.Focus()
             ElseIf sender.Equals(Button6) Then
                 chk = CheckBox6
-                btn = Button6
                 txt = TextBoxPM6
                 chk.Checked = True
                 gPartFile.Check(5) = True
@@ -387,7 +380,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock6.Focus()
             ElseIf sender.Equals(Button7) Then
                 chk = CheckBox7
-                btn = Button7
                 txt = TextBoxPM7
                 chk.Checked = True
                 gPartFile.Check(6) = True
@@ -397,7 +389,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock7.Focus()
             ElseIf sender.Equals(Button8) Then
                 chk = CheckBox8
-                btn = Button8
                 txt = TextBoxPM8
                 chk.Checked = True
                 gPartFile.Check(7) = True
@@ -407,7 +398,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock8.Focus()
             ElseIf sender.Equals(Button9) Then
                 chk = CheckBox9
-                btn = Button9
                 txt = TextBoxPM9
                 chk.Checked = True
                 gPartFile.Check(8) = True
@@ -417,7 +407,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock9.Focus()
             ElseIf sender.Equals(Button10) Then
                 chk = CheckBox10
-                btn = Button10
                 txt = TextBoxPM10
                 chk.Checked = True
                 gPartFile.Check(9) = True
@@ -427,7 +416,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock10.Focus()
             ElseIf sender.Equals(Button11) Then
                 chk = CheckBox11
-                btn = Button11
                 txt = TextBoxPM11
                 chk.Checked = True
                 gPartFile.Check(10) = True
@@ -437,7 +425,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock11.Focus()
             ElseIf sender.Equals(Button12) Then
                 chk = CheckBox12
-                btn = Button12
                 txt = TextBoxPM12
                 chk.Checked = True
                 gPartFile.Check(11) = True
@@ -447,7 +434,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock12.Focus()
             ElseIf sender.Equals(Button13) Then
                 chk = CheckBox13
-                btn = Button13
                 txt = TextBoxPM13
                 chk.Checked = True
                 gPartFile.Check(12) = True
@@ -457,7 +443,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock13.Focus()
             ElseIf sender.Equals(Button14) Then
                 chk = CheckBox14
-                btn = Button14
                 txt = TextBoxPM14
                 chk.Checked = True
                 gPartFile.Check(13) = True
@@ -467,7 +452,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock14.Focus()
             ElseIf sender.Equals(Button15) Then
                 chk = CheckBox15
-                btn = Button15
                 txt = TextBoxPM15
                 chk.Checked = True
                 gPartFile.Check(14) = True
@@ -477,7 +461,6 @@ Public Class FormPartitionSetting
                 TextBoxStartBlock15.Focus()
             ElseIf sender.Equals(Button16) Then
                 chk = CheckBox16
-                btn = Button16
                 txt = TextBoxPM16
                 chk.Checked = True
                 gPartFile.Check(15) = True
@@ -497,7 +480,6 @@ Public Class FormPartitionSetting
         Dim pTitle As String = "打开文件 ..."
         Dim pFilter As String = "二进制格式 (*.bin,*.rom)|*.bin;*.rom|所有文件 (*.*)|*.*"
         Dim pExt As String = ".bin"
-        Dim clsFile As New ClassFile
         If Not ShowOpenFileDialog(OpenFileDialog1, pInitDir, pInitFile, pTitle, pFilter, pExt, fileName) Then
             fileName = ""
         End If
