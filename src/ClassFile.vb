@@ -140,10 +140,10 @@ Class ClassFile
         mRep.TipAll = ""
         mRep.Info = ""
         mRep.Log = ""
-        mRep.Color = 7
+        mRep.Color = gColor.colorNormal
         mRep.ProgText = ""
         For i = 0 To 7
-            mRep.Res(i) = 8
+            mRep.Res(i) = gRes.resNone
             mRep.Tip(i) = ""
         Next
     End Sub
@@ -156,11 +156,11 @@ Class ClassFile
         ReDim mRep.Res(15)
         ReDim mRep.Tip(15)
         For i = 0 To 7
-            mRep.Res(i) = 8
+            mRep.Res(i) = gRes.resNone
             mRep.Tip(i) = ""
         Next
 
-        mRep.ResAll = 8
+        mRep.ResAll = gRes.resNone
         mRep.Info = ""
         mRep.Log = ""
         mRep.Prog = 0
@@ -188,7 +188,7 @@ Class ClassFile
         mRep.ResAll = 1
         mRep.Prog = 0
         mRep.ProgText = progText
-        mRep.Color = 7
+        mRep.Color = gColor.colorNormal
         mRep.TipAll = ""
         mRep.Log = ""
         Report()
@@ -212,10 +212,10 @@ Class ClassFile
         If progText <> "" And info <> "" Then
             mRep.ProgText = progText
             mRep.Info = info & "   (" & Now.ToString() & ")"
-            mRep.Color = 7
+            mRep.Color = gColor.colorNormal
         ElseIf info <> "" Then
             mRep.Info = "    " & info
-            mRep.Color = 1
+            mRep.Color = gColor.colorAlarm
         Else
             mRep.Info = ""
         End If
@@ -227,14 +227,14 @@ Class ClassFile
         mRep.Prog = 100
         If info <> "" Then
             mRep.Info = "    " & info
-            mRep.Color = 1
+            mRep.Color = gColor.colorAlarm
         End If
         Report()
     End Sub
 
     Private Sub ReportAlarm(ByVal info As String)
         mRep.Info = "    " & info
-        mRep.Color = 1
+        mRep.Color = gColor.colorAlarm
         Report()
         Thread.Sleep(10)
     End Sub
@@ -251,7 +251,7 @@ Class ClassFile
 
     Private Sub ReportCaution(ByVal info As String)
         mRep.Info = "    " & info
-        mRep.Color = 5
+        mRep.Color = gColor.colorError
         Report()
     End Sub
 
@@ -271,11 +271,11 @@ Class ClassFile
     ''' carries ResAll 255, after Report has cleared the text.
     ''' </summary>
     Private Sub ReportError(ByVal progtext As String, ByVal info As String)
-        mRep.ResAll = 0
+        mRep.ResAll = gRes.resFail
         If mRep.Prog = 0 Then mRep.Prog = 75
         mRep.ProgText = progtext
         mRep.Info = "    " & info & "   (" & Now.ToString() & ")"
-        mRep.Color = 5
+        mRep.Color = gColor.colorError
         mRep.TipAll = ""
         mRep.Log = mRep.Info
         Report()
@@ -470,8 +470,8 @@ Class ClassFile
     ''' </summary>
     Friend Function OpenFile() As Boolean
         Select Case mOpenFileDataType
-            Case 1
-            Case 2
+            Case gFileDataType.PartTable
+            Case gFileDataType.PartStack
                 Return OpenFileEmmcPtMtk()
             Case Else
                 Return OpenFileByBin()
@@ -895,7 +895,7 @@ Class ClassFile
                 ' The block size sets the .par granularity: 1 MiB for data type 2, otherwise 4
                 ' MiB. Because the Dim with an initializer is inside the loop, each area
                 ' restarts at full size.
-                If mOpenFileDataType = 2 Then
+                If mOpenFileDataType = gFileDataType.PartStack Then
                     blockSize = &H100000
                 End If
                 Dim buf As Byte() = New Byte(blockSize - 1) {}
@@ -2217,7 +2217,7 @@ Class ClassFile
         Dim progText As String
         Dim sumAll As Long
         Dim lenAreaNew(3) As Long
-        Dim sumValue(15) As Long
+        Dim sumValue(gcPartFileMax) As Long
         Dim mes As String = ""
         Dim fw As FileStream = Nothing
         Dim fr As FileStream = Nothing
@@ -2257,7 +2257,7 @@ Class ClassFile
                 End If
                 fCnt(k) = 0
                 progText = ""
-                For j = 0 To 15
+                For j = 0 To gcPartFileMax
                     sumValue(j) = 0
                     If Not gPartFile.Check(j) Then Continue For
                     If k = 0 Then '用户区

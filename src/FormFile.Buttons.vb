@@ -213,7 +213,7 @@ Partial Public Class FormFile
             End If
             mOpenPartFileName = ""
             clsFile.OpenPartFileName = ""
-            clsFile.OpenFileDataType = 0
+            clsFile.OpenFileDataType = gFileDataType.Normal
         Else
             mOpenPartFileName = txtOpenPartTable.Text.Trim
             clsFile.OpenPartFileName = mOpenPartFileName
@@ -545,15 +545,15 @@ Partial Public Class FormFile
         mpImageInfo = New ImageInfo
         With mpImageInfo
             ' There is room for 128 partitions, indexed 0 to 127, all starting empty.
-            ReDim .partitionIndex(128 - 1)
-            ReDim .partitionName(128 - 1)
-            ReDim .isDownload(128 - 1)
-            ReDim .physicalStartAddress(128 - 1)
-            ReDim .partitionSize(128 - 1)
-            ReDim .region(128 - 1)
-            ReDim .fileName(128 - 1)
-            ReDim .fileSize(128 - 1)
-            For i = 0 To 128 - 1
+            ReDim .partitionIndex(gcMAX_PARTITION_COUNT - 1)
+            ReDim .partitionName(gcMAX_PARTITION_COUNT - 1)
+            ReDim .isDownload(gcMAX_PARTITION_COUNT - 1)
+            ReDim .physicalStartAddress(gcMAX_PARTITION_COUNT - 1)
+            ReDim .partitionSize(gcMAX_PARTITION_COUNT - 1)
+            ReDim .region(gcMAX_PARTITION_COUNT - 1)
+            ReDim .fileName(gcMAX_PARTITION_COUNT - 1)
+            ReDim .fileSize(gcMAX_PARTITION_COUNT - 1)
+            For i = 0 To gcMAX_PARTITION_COUNT - 1
                 .partitionIndex(i) = 0
                 .partitionName(i) = ""
                 .isDownload(i) = False

@@ -423,15 +423,15 @@ Partial Class FormFile
         Dim s, d As String
         Dim p() As String
         '---------
-        ReDim gPartFile.Check(15)
-        ReDim gPartFile.Area(15)
-        ReDim gPartFile.FileName(15)
-        ReDim gPartFile.FileSize(15)
-        ReDim gPartFile.StartAddr(15)
-        ReDim gPartFile.PartSize(15)
-        ReDim gPartFile.EndSector(15)
+        ReDim gPartFile.Check(gcPartFileMax)
+        ReDim gPartFile.Area(gcPartFileMax)
+        ReDim gPartFile.FileName(gcPartFileMax)
+        ReDim gPartFile.FileSize(gcPartFileMax)
+        ReDim gPartFile.StartAddr(gcPartFileMax)
+        ReDim gPartFile.PartSize(gcPartFileMax)
+        ReDim gPartFile.EndSector(gcPartFileMax)
         '
-        For i = 0 To 15
+        For i = 0 To gcPartFileMax
             gPartFile.Area(i) = 0
             gPartFile.FileName(i) = ""
         Next i

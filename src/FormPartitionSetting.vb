@@ -15,10 +15,10 @@ Public Class FormPartitionSetting
     ''' These arrays are refilled from the panels on every Setting click. Slot n-1 holds the control
     ''' whose name ends in n.
     ''' </summary>
-    Dim chkPartCheck(15) As CheckBox
-    Dim txtPartName(15) As TextBox
-    Dim txtPartAddr(15) As TextBox
-    Dim cbxPartArea(15) As ComboBox
+    Dim chkPartCheck(gcPartFileMax) As CheckBox
+    Dim txtPartName(gcPartFileMax) As TextBox
+    Dim txtPartAddr(gcPartFileMax) As TextBox
+    Dim cbxPartArea(gcPartFileMax) As ComboBox
 
 
     Public ReadOnly Property Ok() As Boolean
@@ -172,7 +172,7 @@ Public Class FormPartitionSetting
 
             ' All sixteen rows are read whether checked or not, so an unchecked row with an empty
             ' or non-hex offset still throws here.
-            For i = 0 To 15
+            For i = 0 To gcPartFileMax
                 gPartFile.Check(i) = chkPartCheck(i).Checked
                 gPartFile.FileName(i) = txtPartName(i).Text.Trim
                 ' The offset text is read as hex bytes, so "80000" is 524288 bytes, which is
@@ -261,7 +261,7 @@ Public Class FormPartitionSetting
             End If
             My.Computer.FileSystem.WriteAllText(filePart, filetxt & vbCrLf, True)
 
-            For i = 0 To 15
+            For i = 0 To gcPartFileMax
                 ' Only checked rows are written. A checked row is written even when its file name
                 ' is empty.
                 If gPartFile.Check(i) Then
