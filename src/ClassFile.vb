@@ -656,15 +656,15 @@ Class ClassFile
 
             mRep.Prog = 100
             Report()
-            Dim foo As String = ""
+            Dim savedAreas As String = ""
             For i = 0 To 3
                 If mOpt.SelectArea(i) Then
-                    foo &= mAreaName(i) & ", "
+                    savedAreas &= mAreaName(i) & ", "
                 End If
             Next
-            ' With no area still selected, foo is empty and Left gets -2, which throws. The
+            ' With no area still selected, savedAreas is empty and Left gets -2, which throws. The
             ' Catch then reports a save error.
-            ReportAlarm(Lang("已保存缓冲区: ", "Saved buffer: ") & Left(foo, foo.Length - 2))
+            ReportAlarm(Lang("已保存缓冲区: ", "Saved buffer: ") & Left(savedAreas, savedAreas.Length - 2))
             If Not mIsCalcFileMd5 Then
                 ReportAlarm(Lang("用户选择不计算文件 MD5", "User chooses not to Calculating file MD5."))
             End If
@@ -686,16 +686,16 @@ Class ClassFile
     ''' Tries 512-byte records first, then 32-byte records. RecordSize stays at the last value
     ''' tried.
     ''' </summary>
-    Friend Function DecodePartVer(ByRef ver As Integer, ByRef pij As Integer, ByRef info As String) As Boolean
+    Friend Function DecodePartVer(ByRef ver As Integer, ByRef partVersion As Integer, ByRef info As String) As Boolean
         ver = 0
-        pij = 0
+        partVersion = 0
         info = ""
         clsImg.RecordSize = 512
-        If clsImg.DecodePartVer(ver, pij, info) Then
+        If clsImg.DecodePartVer(ver, partVersion, info) Then
             Return True
         End If
         clsImg.RecordSize = 32
-        Return clsImg.DecodePartVer(ver, pij, info)
+        Return clsImg.DecodePartVer(ver, partVersion, info)
     End Function
 
     Friend Function GetImageInfo(ByVal fn As String, ByRef ver As Integer, ByRef partimageproject As Integer, ByRef types As String, _
@@ -1024,18 +1024,18 @@ Class ClassFile
             Dim value As Byte() = sha1.ComputeHash(fs)
             fs.Close()
             fs = Nothing
-            Dim f, fff As String
-            fff = ""
+            Dim hexByte, hexText As String
+            hexText = ""
             For j As Integer = 0 To value.Length - 1
-                f = value(j).ToString("X")
-                If f.Length = 1 Then
-                    f = "0" & f
+                hexByte = value(j).ToString("X")
+                If hexByte.Length = 1 Then
+                    hexByte = "0" & hexByte
                 End If
-                fff &= f
+                hexText &= hexByte
             Next
-            mOpt.ChecksumValue(i) = mAreaName(i) & ": " & fff
+            mOpt.ChecksumValue(i) = mAreaName(i) & ": " & hexText
             mRep.Times = (My.Computer.Clock.TickCount - starttime) / 1000
-            ReportSuccess("计算完成", "计算校验完成 " & mAreaName(i) & ", 校验码(" & mOpt.ChecksumAlgo & "):  " & fff)
+            ReportSuccess("计算完成", "计算校验完成 " & mAreaName(i) & ", 校验码(" & mOpt.ChecksumAlgo & "):  " & hexText)
         Next
         Return True
     End Function
@@ -1059,18 +1059,18 @@ Class ClassFile
             Dim value As Byte() = md5.ComputeHash(fs)
             fs.Close()
             fs = Nothing
-            Dim f, fff As String
-            fff = ""
+            Dim hexByte, hexText As String
+            hexText = ""
             For j As Integer = 0 To value.Length - 1
-                f = value(j).ToString("X")
-                If f.Length = 1 Then
-                    f = "0" & f
+                hexByte = value(j).ToString("X")
+                If hexByte.Length = 1 Then
+                    hexByte = "0" & hexByte
                 End If
-                fff &= f
+                hexText &= hexByte
             Next
-            mOpt.ChecksumValue(i) = mAreaName(i) & ": " & fff
+            mOpt.ChecksumValue(i) = mAreaName(i) & ": " & hexText
             mRep.Times = (My.Computer.Clock.TickCount - starttime) / 1000
-            ReportSuccess("计算完成", "计算校验完成 " & mAreaName(i) & ", 校验码(" & mOpt.ChecksumAlgo & "):  " & fff)
+            ReportSuccess("计算完成", "计算校验完成 " & mAreaName(i) & ", 校验码(" & mOpt.ChecksumAlgo & "):  " & hexText)
         Next
         ReportOnceEnd()
         Return True
@@ -1118,18 +1118,18 @@ Class ClassFile
         Try
             Dim blockSize As Integer
             Dim maxBlockLen As Integer
-            Dim BufLenNew As Long
+            Dim runLen As Long
             Dim ReadBuffer() As Byte
             Dim BufferNew() As Byte
             Dim addr, addrTotal As Long
 
             Dim blockAddr, blockAddrEnd, blockLen As Long
             Const area As Integer = 1
-            Const cubeLen As Integer = 512
+            Const sectorLen As Integer = 512
             Dim blockType As Integer
-            Dim BcsNum As Long
-            Dim fBNum As Integer
-            Dim fA As String()
+            Dim runSum As Long
+            Dim runType As Integer
+            Dim parLines As String()
             Dim fillValue As Byte = 0
             Dim AreaNum As Integer = 3
 
@@ -1147,7 +1147,7 @@ Class ClassFile
                 fw.SetLength(0)
 
                 If i = area Then
-                    fw.SetLength(cubeLen)
+                    fw.SetLength(sectorLen)
                 Else
                     fw.SetLength(&H100000)
                 End If
@@ -1166,7 +1166,7 @@ Class ClassFile
                 ' Area 1 takes at most the first 512 bytes of its file, read as one 512-byte
                 ' block.
                 If i = area Then
-                    blockSize = cubeLen
+                    blockSize = sectorLen
                     blockLen = blockSize
                     If fileLen > blockSize Then
                         fileLen = blockSize
@@ -1186,8 +1186,8 @@ Class ClassFile
                     Else
                         blockLen = fileLen
                     End If
-                    If blockLen Mod cubeLen > 0 Then
-                        blockLen = (blockLen \ cubeLen + 1) * cubeLen
+                    If blockLen Mod sectorLen > 0 Then
+                        blockLen = (blockLen \ sectorLen + 1) * sectorLen
                     End If
                     If blockLen Mod &H20000 > 0 Then
                         blockLen = (blockLen \ &H20000 + 1) * &H20000
@@ -1209,20 +1209,20 @@ Class ClassFile
 
                 ReDim ReadBuffer(blockSize - 1)
                 ReDim BufferNew(blockSize - 1)
-                For haleni As Integer = 0 To blockSize - 1
-                    BufferNew(haleni) = fillValue
+                For bytei As Integer = 0 To blockSize - 1
+                    BufferNew(bytei) = fillValue
                 Next
 
                 addrTotal = 0
                 blockAddrEnd = 0
                 blockAddr = 0
-                BufLenNew = 0
-                BcsNum = 0
+                runLen = 0
+                runSum = 0
                 sumAreaNew = 0
                 areaSum = 0
-                fBNum = 2
-                ReDim fA(0)
-                Dim fANum As Integer = 0
+                runType = 2
+                ReDim parLines(0)
+                Dim parLineNum As Integer = 0
                 For addr = 0 To blockLen - 1 Step blockSize
                     ' The final block is read into a new zeroed array, so bytes past the end
                     ' of the file are summed and written as zeros. The ">=" sends a block
@@ -1250,22 +1250,22 @@ Class ClassFile
                     Else
                         blockType = 1
                     End If
-                    ' fBNum 2 means no run is open yet, so the first block opens a run of its
+                    ' runType 2 means no run is open yet, so the first block opens a run of its
                     ' own type.
-                    If fBNum = 2 Then '初始化第一个block
+                    If runType = 2 Then '初始化第一个block
                         addrTotal = 0
                         blockAddrEnd = 0
                         blockAddr = 0
-                        BufLenNew = 0
-                        BcsNum = 0
-                        fBNum = blockType
+                        runLen = 0
+                        runSum = 0
+                        runType = blockType
                         sumAreaNew = 0
                     End If
                     ' A run closes when the block type changes or when it already holds 4 MiB.
                     ' Only runs with a non-zero sum get a .par line, so all-zero stretches are
                     ' never listed and SaveFile skips them.
-                    If blockType <> fBNum Or BufLenNew >= maxBlockLen Then
-                        If BcsNum > 0 Then '创建新Par文件行
+                    If blockType <> runType Or runLen >= maxBlockLen Then
+                        If runSum > 0 Then '创建新Par文件行
                             ' Line fields, all in hex: run start; then, for area 0, the bytes
                             ' in earlier listed runs, and for other areas the run start again;
                             ' then run start, length and byte sum.
@@ -1274,19 +1274,19 @@ Class ClassFile
                             Else
                                 blockAddrEnd = blockAddr
                             End If
-                            sumAreaNew += BufLenNew
-                            fANum += 1
-                            ReDim Preserve fA(fANum)
-                            fA(fANum) = Hex(addrTotal) & "," & Hex(blockAddrEnd) & "," & Hex(blockAddr) & "," & Hex(BufLenNew) & "," & Hex(BcsNum)
+                            sumAreaNew += runLen
+                            parLineNum += 1
+                            ReDim Preserve parLines(parLineNum)
+                            parLines(parLineNum) = Hex(addrTotal) & "," & Hex(blockAddrEnd) & "," & Hex(blockAddr) & "," & Hex(runLen) & "," & Hex(runSum)
                         End If
-                        BufLenNew = 0  '下一个block的载入缓冲区的字节数为0
+                        runLen = 0  '下一个block的载入缓冲区的字节数为0
                         addrTotal = addr
                         blockAddr = addr
-                        BcsNum = 0
-                        fBNum = blockType
+                        runSum = 0
+                        runType = blockType
                     End If
-                    BufLenNew += blockSize
-                    BcsNum += sumValue
+                    runLen += blockSize
+                    runSum += sumValue
                     If Not BcsChange Or i = area Then
                         fw.Seek(addr, SeekOrigin.Begin)
                         If i = area Then
@@ -1316,16 +1316,16 @@ Class ClassFile
                 fw.Close()
                 fr.Close()
                 ' Closes the last open run, which is listed only when its sum is non-zero.
-                If BufLenNew > 0 AndAlso BcsNum > 0 Then  '创建新Par文件行
+                If runLen > 0 AndAlso runSum > 0 Then  '创建新Par文件行
                     If i = 0 Then
                         blockAddrEnd = sumAreaNew
                     Else
                         blockAddrEnd = blockAddr
                     End If
-                    sumAreaNew += BufLenNew
-                    fANum += 1
-                    ReDim Preserve fA(fANum)
-                    fA(fANum) = Hex(addrTotal) & "," & Hex(blockAddrEnd) & "," & Hex(blockAddr) & "," & Hex(BufLenNew) & "," & Hex(BcsNum)
+                    sumAreaNew += runLen
+                    parLineNum += 1
+                    ReDim Preserve parLines(parLineNum)
+                    parLines(parLineNum) = Hex(addrTotal) & "," & Hex(blockAddrEnd) & "," & Hex(blockAddr) & "," & Hex(runLen) & "," & Hex(runSum)
                 End If
 
                 ' The area size recorded is the padded blockLen, not the file length.
@@ -1333,9 +1333,9 @@ Class ClassFile
 
                 mOpt.ChecksumValue(i) = HexCheckSum(i, areaSum)
                 sumAll += areaSum
-                fA(0) = mDev.Manu & "," & mDev.Device & ",OpenFile,0," & Hex(areaSum)
-                File.WriteAllLines(mOpt.BufferPath + "\buffer" & i.ToString() & ".par", fA)
-                SaveLogNormal(String.Join(vbCrLf, fA))
+                parLines(0) = mDev.Manu & "," & mDev.Device & ",OpenFile,0," & Hex(areaSum)
+                File.WriteAllLines(mOpt.BufferPath + "\buffer" & i.ToString() & ".par", parLines)
+                SaveLogNormal(String.Join(vbCrLf, parLines))
                 mRep.Info = "已导入 " & mAreaName(i) & ", 文件名: " & mOpt.FileName(i) & ", 大小: " & blockLen & " Bytes(0x" & Hex(blockLen) & ")"
                 ReportAlarm(mRep.Info)
                 If mIsCalcFileMd5 Then
@@ -1415,9 +1415,9 @@ Class ClassFile
             Return False
         End If
 
-        Dim akk As Integer
+        Dim partIndex As Integer
         clsImg.ImgAddress = 0
-        If clsImg.FindDecodePart(&H10, akk) Then
+        If clsImg.FindDecodePart(&H10, partIndex) Then
             Dim bufleni As Long = clsImg.EndAddress - clsImg.StartAddress + 1
             Dim buf(bufleni - 1) As Byte
             fs.Seek(clsImg.ImgAddress, SeekOrigin.Begin)
@@ -1430,7 +1430,7 @@ Class ClassFile
         End If
 
         clsImg.ImgAddress = 0
-        If clsImg.FindDecodePart(&H11, akk) Then
+        If clsImg.FindDecodePart(&H11, partIndex) Then
             Dim bufleni As Long = clsImg.EndAddress - clsImg.StartAddress + 1
             Dim buf(bufleni - 1) As Byte
             fs.Seek(clsImg.ImgAddress, SeekOrigin.Begin)
@@ -1727,7 +1727,7 @@ Class ClassFile
             Dim sizeBlock As Integer = CInt(mDev.SizeNandBlock(nArea))
             Dim nBlok As Integer = CInt(mDev.SizeNandBlockSum(nArea))
             Dim bufLen0 As Long = mDev.SizeNand(nArea)
-            Dim cubeLen As Integer = &H200
+            Dim sectorLen As Integer = &H200
             Dim blockParts() As Byte = New Byte(sizeBlock - 1) {}
             Dim sector0() As Byte = New Byte(511) {}
             Array.Clear(sector0, 0, &H200)
@@ -1760,7 +1760,7 @@ Class ClassFile
                 If mBlocks_Checked(i * 6) = 0 Then
                     sizeBlock = CInt(mBlocks_Checked(i * 6 + 2))
                     h = mBlocks_Checked(i * 6 + 1)
-                    n = CInt(mBlocks_Checked(i * 6 + 5) * cubeLen)
+                    n = CInt(mBlocks_Checked(i * 6 + 5) * sectorLen)
                     ' For entries built by CalcUserData_Partition_NF, sector count x 512
                     ' equals the stored length, so the array sized for one device block is
                     ' normally kept.
@@ -1815,7 +1815,7 @@ Class ClassFile
             If area > 0 Then
                 bufLen0 = &H400000  'AreaSizeKByte = 4096 Or 8192
             End If
-            Dim cubeLen As Integer = &H200
+            Dim sectorLen As Integer = &H200
             Dim blockParts() As Byte = New Byte(sizeBlock - 1) {}
             Dim sector0() As Byte = New Byte(511) {}
             Array.Clear(sector0, 0, &H200)
@@ -1843,7 +1843,7 @@ Class ClassFile
                 If mBlocks_Checked(i * 6) = area Then
                     sizeBlock = CInt(mBlocks_Checked(i * 6 + 2))
                     h = mBlocks_Checked(i * 6 + 1)
-                    n = CInt(mBlocks_Checked(i * 6 + 5) * cubeLen)
+                    n = CInt(mBlocks_Checked(i * 6 + 5) * sectorLen)
                     If n <> sizeBlock Then
                         blockParts = New Byte(sizeBlock) {}
                     End If
@@ -1967,16 +1967,16 @@ Class ClassFile
             Dim nStart As Long
             Dim nEnd As Long
             Dim nLen As Long
-            Dim nBlockBad As Long
-            Dim nBlockMul As Long
+            Dim nLastUsed As Long
+            Dim nSpan As Long
 
             Dim pStartLst As New ArrayList
             Dim pEndLst As New ArrayList
-            Dim pMulLst As New ArrayList
             Dim pLenLst As New ArrayList
-            Dim pNandLst As New ArrayList
+            Dim pSpanLst As New ArrayList
+            Dim pLastLst As New ArrayList
             Dim pBufLst As New ArrayList
-            Dim pBadLst As New ArrayList
+            Dim pPartLst As New ArrayList
 
             Dim nSectorNum As Integer = CInt(mDev.SizeAllNand \ 512 - 1)
             Dim nAreaNum As Integer = 0
@@ -2002,23 +2002,23 @@ Class ClassFile
                 nLen = BitConverter.ToInt32(bytesDefine2, iOffset + 12)
                 ' Example: start 22h, end 1021h and length 800h give a span of 1000h and a
                 ' last used unit of 821h, which is start + length - 1.
-                nBlockMul = nEnd - nStart + 1
-                nBlockBad = nStart + nLen - 1
+                nSpan = nEnd - nStart + 1
+                nLastUsed = nStart + nLen - 1
 
                 ' A record is rejected when its start is past its end or its length does not
                 ' fit in its span. One bad record fails the whole table.
-                If nStart > nEnd OrElse nLen > nBlockMul Then
+                If nStart > nEnd OrElse nLen > nSpan Then
                     reStr = Lang("分区表数据格式不正确(Ept33)! 请打开有效的分区表文件... ", "The Partition Table data format is not correct(Ept33). Please open a valid Partition Table file. ")
-                    reStr = reStr & vbCrLf & "  (" & Hex(nStart) & " - " & Hex(nEnd) & " = " & Hex(nBlockMul) & " * " & Hex(nLen) & " # " & Hex(nSectorNum) & ")"
+                    reStr = reStr & vbCrLf & "  (" & Hex(nStart) & " - " & Hex(nEnd) & " = " & Hex(nSpan) & " * " & Hex(nLen) & " # " & Hex(nSectorNum) & ")"
                     Return False
                 End If
                 pStartLst.Add(nStart)
                 pEndLst.Add(nEnd)
-                pMulLst.Add(nLen)
-                pLenLst.Add(nBlockMul)
-                pNandLst.Add(nBlockBad)
+                pLenLst.Add(nLen)
+                pSpanLst.Add(nSpan)
+                pLastLst.Add(nLastUsed)
                 pBufLst.Add(bufLen)
-                pBadLst.Add(nPart)
+                pPartLst.Add(nPart)
 
                 iOffset += 16
                 bufLen = bufLen + nLen
@@ -2050,11 +2050,11 @@ Class ClassFile
             For iPart = 0 To pStartLst.Count - 1
                 partTable(0, iPart) = CInt(pStartLst(iPart))
                 partTable(1, iPart) = CInt(pEndLst(iPart))
-                partTable(2, iPart) = CInt(pMulLst(iPart))
-                partTable(3, iPart) = CInt(pLenLst(iPart))
-                partTable(4, iPart) = CInt(pNandLst(iPart))
+                partTable(2, iPart) = CInt(pLenLst(iPart))
+                partTable(3, iPart) = CInt(pSpanLst(iPart))
+                partTable(4, iPart) = CInt(pLastLst(iPart))
                 partTable(5, iPart) = CInt(pBufLst(iPart))
-                partTable(6, iPart) = CInt(pBadLst(iPart))
+                partTable(6, iPart) = CInt(pPartLst(iPart))
                 If nAreaNum = 0 Then
                     ReportAlarm("Part #" & ModuleCommon.Hex00(iPart) & ":  " & Hex(partTable(0, iPart)) & " - " & Hex(partTable(1, iPart)) & "  *" & Hex(partTable(2, iPart)) & "  #" & Hex(partTable(4, iPart)) & ".")
                 Else
@@ -2086,66 +2086,63 @@ Class ClassFile
             Dim sizeBlock As Integer = CInt(mDev.SizeNandBlock(0))
             Dim nBlok As Integer = CInt(mDev.SizeNandBlockSum(0))
             Dim bufLen As Long = mDev.SizeNand(0)
-            Dim cubeLen As Integer = &H200
+            Dim sectorLen As Integer = &H200
             Dim nBlockArea As Integer
             Dim arrArea As New ArrayList
             Dim arrAdrs As New ArrayList
-            Dim arrAdre As New ArrayList
+            Dim arrSectors As New ArrayList
             Dim arrBufs As New ArrayList
             Dim arrLens As New ArrayList
-            Dim arrNL As New ArrayList
+            Dim arrBw As New ArrayList
 
-            Dim nSector As Long
-            Dim nC As Integer
+            Dim nStartAddr As Long
+            Dim nChunks As Integer
             Dim j As Long
             Dim k As Long
 
 
             ' This is the number of sectors per device block. A SizeNandBlock below 512 makes
             ' it 0, the Mod below then throws, and the Catch returns False.
-            nBlockArea = sizeBlock \ cubeLen
+            nBlockArea = sizeBlock \ sectorLen
             Dim PartNum As Integer = UBound(mPAR, 2)
             Dim bufLen1 As Long = 0
             Dim i As Integer
             For i = 0 To PartNum
-                Dim nAreai As Long = mPAR(0, i)      'Area
-                Dim operPartiji As Long = mPAR(1, i) 'Operate 
+                Dim nStartSector As Long = mPAR(0, i)      'Start sector
                 Dim nlen As Integer = mPAR(2, i)     'Blocks 
-                Dim nBads As Integer = mPAR(3, i)    'Blocks (real's)
-                Dim nBlockii As Long = mPAR(4, i)
-                Dim nPartii = mPAR(6, i)
-                nSector = nAreai * cubeLen
+                Dim nPart = mPAR(6, i)
+                nStartAddr = nStartSector * sectorLen
                 If nlen > 0 Then
                     ' Example with a 512 KiB block (1024 sectors): a part at sector 22h with
-                    ' 2500 sectors gives nC = 3 chunks. They sit at bytes 4400h, 84400h and
+                    ' 2500 sectors gives nChunks = 3 chunks. They sit at bytes 4400h, 84400h and
                     ' 104400h and hold 80000h, 80000h and 38800h bytes. The last chunk holds
                     ' the 452 leftover sectors.
-                    Dim nBlkI As Integer = nlen Mod nBlockArea  '末尾残余的BLOCK
-                    If nBlkI <> 0 Then
-                        nC = (nlen \ nBlockArea * nBlockArea + nBlockArea) \ nBlockArea
+                    Dim nLastSectors As Integer = nlen Mod nBlockArea  '末尾残余的BLOCK
+                    If nLastSectors <> 0 Then
+                        nChunks = (nlen \ nBlockArea * nBlockArea + nBlockArea) \ nBlockArea
                     Else
-                        nBlkI = nBlockArea
-                        nC = nlen \ nBlockArea
+                        nLastSectors = nBlockArea
+                        nChunks = nlen \ nBlockArea
                     End If
-                    If nC = 0 Then nC = 1
-                    For j = 0 To nC - 1
+                    If nChunks = 0 Then nChunks = 1
+                    For j = 0 To nChunks - 1
                         ' Chunks are cut at whole-block steps from the part's own start, not
                         ' at device block boundaries.
-                        k = nSector + j * nBlockArea * cubeLen
-                        arrArea.Add(nPartii) '//PartType
+                        k = nStartAddr + j * nBlockArea * sectorLen
+                        arrArea.Add(nPart) '//PartType
                         arrAdrs.Add(k)
                         ' The data file holds the parts packed back to back, so this running
                         ' total is where the chunk's bytes start in that file.
                         arrBufs.Add(bufLen1)
-                        arrNL.Add(bw)
-                        If j = nC - 1 Then
-                            arrAdre.Add(nBlkI)    '//Part save Devices end addr
-                            arrLens.Add(cubeLen * nBlkI)
-                            bufLen1 = bufLen1 + cubeLen * nBlkI
+                        arrBw.Add(bw)
+                        If j = nChunks - 1 Then
+                            arrSectors.Add(nLastSectors)    '//Part save Devices end addr
+                            arrLens.Add(sectorLen * nLastSectors)
+                            bufLen1 = bufLen1 + sectorLen * nLastSectors
                         Else
-                            arrAdre.Add(nBlockArea)
-                            arrLens.Add(cubeLen * nBlockArea)
-                            bufLen1 = bufLen1 + cubeLen * nBlockArea
+                            arrSectors.Add(nBlockArea)
+                            arrLens.Add(sectorLen * nBlockArea)
+                            bufLen1 = bufLen1 + sectorLen * nBlockArea
                         End If
                     Next
                 End If
@@ -2159,8 +2156,8 @@ Class ClassFile
                 block_checked(i * 6 + 1) = CLng(arrAdrs(i))
                 block_checked(i * 6 + 2) = CLng(arrLens(i))       '有效的长度
                 block_checked(i * 6 + 3) = CLng(arrBufs(i))
-                block_checked(i * 6 + 4) = CLng(arrNL(i))
-                block_checked(i * 6 + 5) = CLng(arrAdre(i))
+                block_checked(i * 6 + 4) = CLng(arrBw(i))
+                block_checked(i * 6 + 5) = CLng(arrSectors(i))
             Next
 
             Return True
@@ -2216,7 +2213,7 @@ Class ClassFile
         Dim fileName(3) As String
         Dim progText As String
         Dim sumAll As Long
-        Dim lenAreaNew(3) As Long
+        Dim areaSum(3) As Long
         Dim sumValue(gcPartFileMax) As Long
         Dim mes As String = ""
         Dim fw As FileStream = Nothing
@@ -2237,7 +2234,7 @@ Class ClassFile
                 fw.Flush()
                 fw.Close()
                 fileName(k) = ""
-                lenAreaNew(k) = 0
+                areaSum(k) = 0
                 CreateNewPar(k)
                 mOpt.ChecksumValue(k) = HexCheckSum(k, 0)
                 mOpt.SelectArea(k) = False
@@ -2356,7 +2353,7 @@ Class ClassFile
 
                     ' Accumulates the byte sum of the area, which is later passed to
                     ' HexCheckSum.
-                    lenAreaNew(k) += sumValue(j)
+                    areaSum(k) += sumValue(j)
                     progText &= partFile & ", "
                     ReportAlarm("    零散文件 " & partFile & " 导入到指定地址:0x" & Hex(gPartFile.StartAddr(j)) & ", File " & mOpt.ChecksumAlgo & ":" & HexCheckSum(sumValue(j)))
                 Next
@@ -2365,7 +2362,7 @@ Class ClassFile
                     fw.Flush()
                     fw.Close()
                     progText = Left(progText, progText.Length - 2)
-                    ReportAlarm(mAreaName(k) & " 已导入" & fCnt(k).ToString() & "个零散文件 " & progText & ", Buffer " + mOpt.ChecksumAlgo & ":" & HexCheckSum(lenAreaNew(k)))
+                    ReportAlarm(mAreaName(k) & " 已导入" & fCnt(k).ToString() & "个零散文件 " & progText & ", Buffer " + mOpt.ChecksumAlgo & ":" & HexCheckSum(areaSum(k)))
                 End If
             Next
             Dim isCheckSumed As Boolean = False
@@ -2395,7 +2392,7 @@ Class ClassFile
                     For i As Integer = 0 To buf.Length - 1
                         sumAll += buf(i)
                     Next
-                    lenAreaNew(k) = sumAll
+                    areaSum(k) = sumAll
                     fw = New FileStream(bufFile, FileMode.OpenOrCreate, FileAccess.Write, FileShare.Write, &H100000)
                     ReDim Preserve buf(511)
                     fw.Seek(0, SeekOrigin.Begin)
@@ -2403,7 +2400,7 @@ Class ClassFile
                     fw.Flush()
                     fw.Close()
                     fileName(k) = fn
-                    ReportAlarm(mAreaName(k) & " 已单独导入文件 " & partFile & ", Buffer " & mOpt.ChecksumAlgo & ":" & HexCheckSum(lenAreaNew(k)))
+                    ReportAlarm(mAreaName(k) & " 已单独导入文件 " & partFile & ", Buffer " & mOpt.ChecksumAlgo & ":" & HexCheckSum(areaSum(k)))
                     isCheckSumed = True
                 End If
             End If
@@ -2415,7 +2412,7 @@ Class ClassFile
                 For ii As Integer = 0 To 7 - fn.Length
                     fn &= " "
                 Next
-                mOpt.ChecksumValue(k) = HexCheckSum(k, lenAreaNew(k))
+                mOpt.ChecksumValue(k) = HexCheckSum(k, areaSum(k))
                 If k = 1 Then
                     If isCheckSumed Then
                         mOpt.SelectArea(k) = True

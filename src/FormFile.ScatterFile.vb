@@ -122,8 +122,8 @@ Partial Class FormFile
                         '
                         Return False
                     Else
-                        Dim fadterline As String = ""
-                        Dim pifsize As Int64 = 0
+                        Dim padText As String = ""
+                        Dim paddedSize As Int64 = 0
                         j = 0
 
                         '
@@ -234,23 +234,23 @@ Partial Class FormFile
                             End If
                             '
                             s = s & (i + 1).ToString & "," & mpImageInfo.partitionName(i) & "," & mpImageInfo.isDownload(i).ToString & ",0x" & Hex(mpImageInfo.physicalStartAddress(i)) & ","
-                            fadterline = ""
-                            pifsize = mpImageInfo.fileSize(i)
+                            padText = ""
+                            paddedSize = mpImageInfo.fileSize(i)
                             ' The length is padded up to a multiple of 16 for the table only. A
                             ' 1000-byte file shows as 0x3F0 (1008) with "(补齐+8Byte)". The end
                             ' address uses the padded length: start + padded - 1.
-                            If pifsize Mod 16 > 0 Then
-                                pifsize = (pifsize \ 16 + 1) * 16
-                                fadterline = "(补齐+" & (16 - (mpImageInfo.fileSize(i) Mod 16)).ToString & "Byte)"
+                            If paddedSize Mod 16 > 0 Then
+                                paddedSize = (paddedSize \ 16 + 1) * 16
+                                padText = "(补齐+" & (16 - (mpImageInfo.fileSize(i) Mod 16)).ToString & "Byte)"
                             End If
                             ' A partition whose size is still 0 prints "0" as its end address,
                             ' whatever its start address is.
                             If mpImageInfo.partitionSize(i) = 0 Then
                                 s = s & "0"
                             Else
-                                s = s & "0x" & Hex(mpImageInfo.physicalStartAddress(i) + pifsize - 1)
+                                s = s & "0x" & Hex(mpImageInfo.physicalStartAddress(i) + paddedSize - 1)
                             End If
-                            s = s & "," & mpImageInfo.region(i) & "," & mpImageInfo.fileName(i) & ",0x" & Hex(pifsize) & fadterline
+                            s = s & "," & mpImageInfo.region(i) & "," & mpImageInfo.fileName(i) & ",0x" & Hex(paddedSize) & padText
                             '
                             Pro(s, Color.Black)
                             '

@@ -144,11 +144,11 @@ Partial Public Class FormFile
                 Me.Icon = My.Resources.tSave
                 Me.Text = Lang("保存文件", "Save File")
 
-                Dim lff As String = ""
-                If Not mOpt.FileName Is Nothing Then lff = mOpt.FileName(0)
+                Dim sourceFile As String = ""
+                If Not mOpt.FileName Is Nothing Then sourceFile = mOpt.FileName(0)
                 txtNoteSaveFile.Text =
                     "器件选型：" & mDev.types & "[" & mDev.Manu & "]" & mDev.Device & _
-                    vbCrLf & "数据来源：" & lff & _
+                    vbCrLf & "数据来源：" & sourceFile & _
                     vbCrLf & "算法名称：" & mDev.AppName & _
                     vbCrLf & "保存时间：" & Now.ToString
 

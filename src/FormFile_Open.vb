@@ -5,24 +5,24 @@ Partial Public Class FormFile
     ''' </summary>
     Private Function ScanImage(ByVal fn As String) As Boolean
 
-        Dim pt As Integer
-        Dim ua As Integer
-        Dim ff As Integer
-        Dim sl As Long
-        Dim ps As String = ""
-        Dim ms As String = ""
-        Dim ds As String = ""
-        Dim pw As String = ""
+        Dim ver As Integer
+        Dim partImageProject As Integer
+        Dim blockSize As Integer
+        Dim sizeAll As Long
+        Dim types As String = ""
+        Dim manu As String = ""
+        Dim device As String = ""
+        Dim note As String = ""
 
         Try
 
             Me.txtNoteOpenFile.Text = ""
 
-            If Not clsFile.GetImageInfo(fn, pt, ua, ps, ms, ds, sl, ff, mOpt.SelectAreaSize, mOpt.SelectArea, pw) Then
+            If Not clsFile.GetImageInfo(fn, ver, partImageProject, types, manu, device, sizeAll, blockSize, mOpt.SelectAreaSize, mOpt.SelectArea, note) Then
                 Return False
             End If
-            mManuAtImage = ms
-            mDeviceAtImage = ds
+            mManuAtImage = manu
+            mDeviceAtImage = device
 
         Catch ex As Exception
             MsgBox(ex.ToString)
