@@ -1,6 +1,6 @@
 Imports System.Security.Cryptography
 
-''' <summary>Jobs 7 to 9: the host's calls CreateBuffer, ClearBuffer(Close) and CalcCheckSum.</summary>
+''' <summary>The host's calls CreateBuffer, ClearBuffer(Close) and CalcCheckSum.</summary>
 Public Class BufferTests
 
     Private Shared Function Hex(data As Byte()) As String

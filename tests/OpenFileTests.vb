@@ -1,7 +1,7 @@
 Imports System.Security.Cryptography
 Imports GALVALIA.ModuleFile
 
-''' <summary>Jobs 1 to 4: the Open File tab.</summary>
+''' <summary>The Open File tab.</summary>
 Public Class OpenFileTests
 
     Private Shared Function Md5Of(fn As String) As String

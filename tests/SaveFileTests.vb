@@ -1,6 +1,6 @@
 Imports System.Security.Cryptography
 
-''' <summary>Job 6: the Save File tab.</summary>
+''' <summary>The Save File tab.</summary>
 Public Class SaveFileTests
 
     ''' <summary>Buffers as the programmer keeps them: created at its start, then filled.</summary>

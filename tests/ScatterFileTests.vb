@@ -1,7 +1,7 @@
 Imports GALVALIA.ModuleMain
 Imports UP2013Module.ModuleDLL
 
-''' <summary>Job 5: the Open Scattered File tab and the Partition Setting dialog.</summary>
+''' <summary>The Open Scattered File tab and the Partition Setting dialog.</summary>
 Public Class ScatterFileTests
 
     Private Shared Function Part(h As TestHost, name As String, value As Byte, length As Integer) As String
