@@ -988,8 +988,6 @@ Class ClassFile
     End Function
 
     Private Function CalcEmmcTotalChecksum(ByVal Opt As UP2013Module.ModuleDLL.gOptionStructure) As String
-        Dim ret00 As String = ""
-        Dim ret As String = ""
         Dim calcAll As Long = 0
         Dim ss As String()
 
@@ -1000,8 +998,7 @@ Class ClassFile
             End If
         Next
 
-        ret00 = HexCheckSum(calcAll)
-        Return "CHECKSUM: " & ret00
+        Return "CHECKSUM: " & HexCheckSum(calcAll)
     End Function
 
 
@@ -1587,8 +1584,7 @@ Class ClassFile
         'ecsd 校验和[CalcEcsdSum]
         Dim ecsdSum, ecsdChecksum As UInt32
         If calcEcsd Then
-            Dim ecsd As Byte() = New Byte(0) {}
-            ecsd = My.Computer.FileSystem.ReadAllBytes(mOpt.BufferPath & "\buffer1.buf")
+            Dim ecsd As Byte() = My.Computer.FileSystem.ReadAllBytes(mOpt.BufferPath & "\buffer1.buf")
             ' The EXTCSD input is exactly 512 bytes: a shorter buffer1 is padded with zeros
             ' and a longer one is cut.
             ReDim Preserve ecsd(511)
@@ -1667,8 +1663,7 @@ Class ClassFile
         Try
             mCancel = False
             Dim starttime As Single = My.Computer.Clock.TickCount
-            Dim flag As Boolean = True
-            flag = OpenFileEmmcPtMtk_ParsePartFile()
+            Dim flag As Boolean = OpenFileEmmcPtMtk_ParsePartFile()
             If Not flag Then
                 Return False
             End If
@@ -1892,9 +1887,8 @@ Class ClassFile
             ReportAlarm(Lang("正在解析分区表信息...", "Loading Partition Table information. "))
             ReportAlarm(Lang("分区表文件: ", "Partition-table file: ") & mOpenPartFileName)
 
-            Dim blnRet As Boolean = False
             Dim chErr As String = ""
-            blnRet = GetPartTable_LeapDef2(mOpenPartFileName, chErr, mPAR)
+            Dim blnRet As Boolean = GetPartTable_LeapDef2(mOpenPartFileName, chErr, mPAR)
             If Not blnRet Then
                 ReportError(Lang("解析错误", "Load failure"), chErr)
                 Return False
@@ -1946,7 +1940,6 @@ Class ClassFile
                 Return False
             End If
 
-            bytesPart = New Byte(511) {}
             bytesPart = My.Computer.FileSystem.ReadAllBytes(fileName)
             bytesToCheck = New Byte(15) {}
             Array.Copy(bytesPart, 0, bytesToCheck, 0, 16)

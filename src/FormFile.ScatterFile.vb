@@ -396,7 +396,7 @@ Partial Class FormFile
         ' and the boot size in bytes, so "100000" is 1048576 bytes, the same 1 MiB used when
         ' sizing boot partitions. Text that is not hex makes CLng throw.
         gPartFile.AreaSize(0) = CLng("&h" & cboUserAreaSectorMax.Text)
-        gPartFile.AreaSize(1) = CLng(512)
+        gPartFile.AreaSize(1) = 512
         ' BOOT2 is always given the same size as BOOT1.
         gPartFile.AreaSize(2) = CLng("&h" & cboBootSize.Text)
         gPartFile.AreaSize(3) = gPartFile.AreaSize(2)

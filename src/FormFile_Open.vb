@@ -104,7 +104,6 @@ Partial Public Class FormFile
             af = System.IO.Path.GetDirectoryName(fn)
             If Strings.Right(af, 1) <> "\" Then af = af & "\"
             bn = System.IO.Path.GetFileNameWithoutExtension(fn)
-            System.IO.Path.GetExtension(fn)
 
             fx = ""
             For i = 0 To 3
