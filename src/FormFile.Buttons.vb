@@ -527,9 +527,6 @@ Partial Public Class FormFile
             txtOpnePartXmlFile.SelectionStart = txtOpnePartXmlFile.Text.Length
             ToolTip1.SetToolTip(txtOpnePartXmlFile, txtOpnePartXmlFile.Text)
 
-            Dim Mtk() As String = Split(mDev.Device, " ")
-            If InStr(Mtk(0), "/") > 0 Then Mtk(0) = Replace(Mtk(0), "/", "_")
-
             'Open Scatter File Finish!
             OpenPartXmlFile = True
         Else

@@ -41,7 +41,7 @@ Partial Class FormFile
         If InStr(pa(0), "/") > 0 Then
             pa(0) = Replace(pa(0), "/", "_")
         End If
-        Dim pfn() As String = Split(scatterfilename, "_")
+        Dim pfn() As String
         mpImageInfo.outputimg = "PROSv2_" & mpImageInfo.mtkplatformname & "_" & pa(0) & ".img"
 
         Dim xsize As Int64 = 0

@@ -25,7 +25,7 @@ Module ModuleMain
 
     Friend Structure gConfigMainXmlStructure    '读xml的auto文件 XmlrdReadSpareBuffer
         Friend SectionSum As Integer   '实际个数
-        Friend Section As String       '<Block那么老高的>
+        Friend Section As String       '节名称
         Friend Name() As String       '节点属性
         Friend Value() As String       '节点属性值
     End Structure
